@@ -5,7 +5,7 @@ Imports System.IO
 Public Class Form27
     Dim WithEvents bgw As New BackgroundWorker
     Dim WithEvents bgw1 As New BackgroundWorker
-    Dim shObj = Activator.CreateInstance(Type.GetTypeFromProgID("Shell.Application"))
+    Dim shObj = CreateObject("Shell.Application")
 
     Private Sub Form27_Load(sender As Object, e As EventArgs) Handles MyBase.Load
         bgw.WorkerReportsProgress = True
