@@ -55,12 +55,12 @@ Namespace DevComponents.DotNetBar.Controls
             Dim outer = Math.Min(Width, Height) * 0.45F
             For i = 0 To SpokeCount - 1
                 Dim angle = (i + firstSpoke) * 2 * Math.PI / SpokeCount
+                Dim dx = CSng(Math.Cos(angle)) * outer, dy = CSng(Math.Sin(angle)) * outer
                 Dim alpha = If(IsRunning, 40 + 215 * i \ (SpokeCount - 1), 255)
                 Using pen As New Pen(Color.FromArgb(alpha, ProgressColor), Math.Max(2.0F, outer / 10))
                     pen.StartCap = Drawing2D.LineCap.Round
                     pen.EndCap = Drawing2D.LineCap.Round
-                    g.DrawLine(pen, centre.X + CSng(Math.Cos(angle)) * outer * 0.6F, centre.Y + CSng(Math.Sin(angle)) * outer * 0.6F,
-                               centre.X + CSng(Math.Cos(angle)) * outer, centre.Y + CSng(Math.Sin(angle)) * outer)
+                    g.DrawLine(pen, centre.X + dx * 0.6F, centre.Y + dy * 0.6F, centre.X + dx, centre.Y + dy)
                 End Using
             Next
             If ProgressTextVisible Then
