@@ -22,12 +22,13 @@ Public Class Form27
         Dim response As HttpWebResponse = req.GetResponse()
         Dim sr As StreamReader = New StreamReader(response.GetResponseStream())
         Newversion = sr.ReadToEnd()
+        sr.Close()
 
 
         Dim currentversion As String = FileVersionInfo.GetVersionInfo(exePath).ProductVersion
         If Newversion <> currentversion Then
             Dim finfo As New FileInfo(exePath)
-            Me.CircularProgress1.IsRunning = True
+            Me.Invoke(New Action(Of Object)(Sub(progress) progress.IsRunning = True), Me.CircularProgress1)
             Dim sourceURL As String = ("http://updates.example/update/In_Out/update.zip")
             Dim sourceuri As New Uri(sourceURL)
             Dim webclient As New WebClient
@@ -42,7 +43,7 @@ Public Class Form27
         Exit Sub
 L1:
 10:
-        Me.CircularProgress1.IsRunning = Not Me.CircularProgress1.IsRunning
+        Me.Invoke(New Action(Of Object)(Sub(progress) progress.IsRunning = Not progress.IsRunning), Me.CircularProgress1)
         MessageBox.Show(" فشل عملية الاتصال بالانترنت")
         Shell(Application.StartupPath & "\In_Out.exe", 1)
         End
@@ -53,17 +54,26 @@ L1:
     End Sub
 
     Private Sub CircularProgress1_Paint(sender As Object, e As System.Windows.Forms.PaintEventArgs) Handles CircularProgress1.Paint
-        Dim gp As New Drawing2D.GraphicsPath
-        gp.AddEllipse(0, 0, Me.CircularProgress1.Width, Me.CircularProgress1.Height)
-        Me.CircularProgress1.Region = New Region(gp)
+        If Me.CircularProgress1.Region IsNot Nothing Then Exit Sub
+        Using gp As New Drawing2D.GraphicsPath
+            gp.AddEllipse(0, 0, Me.CircularProgress1.Width, Me.CircularProgress1.Height)
+            Me.CircularProgress1.Region = New Region(gp)
+        End Using
     End Sub
     Private Sub Form27_Paint(sender As Object, e As System.Windows.Forms.PaintEventArgs) Handles MyBase.Paint
-        Dim gp As New Drawing2D.GraphicsPath
-        gp.AddEllipse(0, 0, Me.Width, Me.Height)
-        Me.Region = New Region(gp)
+        If Me.Region IsNot Nothing Then Exit Sub
+        Using gp As New Drawing2D.GraphicsPath
+            gp.AddEllipse(0, 0, Me.Width, Me.Height)
+            Me.Region = New Region(gp)
+        End Using
     End Sub
 
     Private Sub webclient_DownloadDataCompleted(ByVal sender As Object, ByVal e As System.ComponentModel.AsyncCompletedEventArgs)
+        If e.Error IsNot Nothing Then
+            MessageBox.Show(" فشل عملية الاتصال بالانترنت")
+            Shell(Application.StartupPath & "\In_Out.exe", 1)
+            End
+        End If
         Dim zipfolder = shObj.NameSpace(Application.StartupPath)
         Dim unzipfodler = shObj.NameSpace(Application.StartupPath & "\update.zip")
         zipfolder.CopyHere(unzipfodler.Items, 16)

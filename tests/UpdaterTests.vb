@@ -4,8 +4,8 @@ Public Class UpdaterTests
     Private Shared ReadOnly Out As String = Path.GetFullPath(Path.Combine(AppContext.BaseDirectory, "../../../../out"))
 
     ' Starts the updater with the update server stand-in offering In_Out 1.1.0 under Version.txt serverVersion
-    ' (no server when Nothing); returns the updater's folder once In_Out has written its log.
-    Private Shared Function RunUpdater(serverVersion As String) As String
+    ' (no server when Nothing; no update.zip unless withArchive); returns the updater's folder once In_Out has written its log.
+    Private Shared Function RunUpdater(serverVersion As String, Optional withArchive As Boolean = True) As String
         Dim app = Directory.CreateTempSubdirectory("app").FullName
         For Each file In Directory.GetFiles(Path.Combine(Out, "app"))
             IO.File.Copy(file, Path.Combine(app, Path.GetFileName(file)))
@@ -19,7 +19,7 @@ Public Class UpdaterTests
             Dim folder = Directory.CreateTempSubdirectory("server").FullName
             Dim offer = Directory.CreateDirectory(Path.Combine(folder, "update", "In_Out")).FullName
             IO.File.WriteAllText(Path.Combine(offer, "Version.txt"), serverVersion)
-            ZipFile.CreateFromDirectory(Path.Combine(Out, "in_out-1.1.0"), Path.Combine(offer, "update.zip"))
+            If withArchive Then ZipFile.CreateFromDirectory(Path.Combine(Out, "in_out-1.1.0"), Path.Combine(offer, "update.zip"))
             server = Process.Start("mono", {Path.Combine(Out, "server", "UpdateServer.exe"), port.ToString(), folder})
             Dim deadline = DateTime.Now.AddSeconds(20)
             Do
@@ -70,6 +70,12 @@ Public Class UpdaterTests
         Assert.True(IO.File.Exists(Path.Combine(app, "update.zip")))
         Assert.Equal("1.1.0", FileVersionInfo.GetVersionInfo(Path.Combine(app, "In_Out.exe")).ProductVersion)
         Assert.Equal("In_Out 1.1.0 started", StartedVersions(app))
+    End Sub
+
+    <Fact>
+    Public Sub AFailedDownloadSaysTheConnectionFailedAndStartsInOutUnchanged()
+        Dim app = RunUpdater("1.1.0", withArchive:=False)
+        Assert.Equal("In_Out 1.0.0 started", StartedVersions(app))
     End Sub
 
     <Fact>

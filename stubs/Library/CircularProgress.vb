@@ -35,7 +35,7 @@ Namespace DevComponents.DotNetBar.Controls
             AddHandler turnTimer.Tick, AddressOf Turn
         End Sub
 
-        ' IsRunning is set from other threads, so the turning is driven by a timer on the control's own thread.
+        ' While IsRunning is True, a timer on the control's own thread turns the spokes.
         Protected Overrides Sub OnHandleCreated(e As EventArgs)
             MyBase.OnHandleCreated(e)
             turnTimer.Start()
