@@ -33,7 +33,7 @@ Public Class Form27
             Dim sourceuri As New Uri(sourceURL)
             Dim webclient As New WebClient
             If Not (Directory.Exists(finfo.Directory.FullName)) Then Directory.CreateDirectory(finfo.Directory.FullName)
-            AddHandler webclient.DownloadFileCompleted, New System.ComponentModel.AsyncCompletedEventHandler(AddressOf Me.webclient_DownloadDataCompleted)
+            AddHandler webclient.DownloadFileCompleted, New System.ComponentModel.AsyncCompletedEventHandler(AddressOf Me.webclient_DownloadFileCompleted)
             webclient.DownloadFileAsync(sourceuri, Application.StartupPath & "\update.zip")
         Else
             MessageBox.Show("لايوجد تحديثات جديدة")
@@ -68,15 +68,15 @@ L1:
         End Using
     End Sub
 
-    Private Sub webclient_DownloadDataCompleted(ByVal sender As Object, ByVal e As System.ComponentModel.AsyncCompletedEventArgs)
+    Private Sub webclient_DownloadFileCompleted(ByVal sender As Object, ByVal e As System.ComponentModel.AsyncCompletedEventArgs)
         If e.Error IsNot Nothing Then
             MessageBox.Show(" فشل عملية الاتصال بالانترنت")
             Shell(Application.StartupPath & "\In_Out.exe", 1)
             End
         End If
-        Dim zipfolder = shObj.NameSpace(Application.StartupPath)
-        Dim unzipfodler = shObj.NameSpace(Application.StartupPath & "\update.zip")
-        zipfolder.CopyHere(unzipfodler.Items, 16)
+        Dim startupFolder = shObj.NameSpace(Application.StartupPath)
+        Dim updateZip = shObj.NameSpace(Application.StartupPath & "\update.zip")
+        startupFolder.CopyHere(updateZip.Items, 16)
         MessageBox.Show("تم استكمال التحميل بنجاح.")
         Shell(Application.StartupPath & "\In_Out.exe", 1)
         End
