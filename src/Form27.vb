@@ -17,7 +17,7 @@ Public Class Form27
 
         Dim Newversion As String
 
-        Dim exePath() As Char = Path.Combine(System.Environment.GetFolderPath(System.Environment.SpecialFolder.ApplicationData), Application.StartupPath & "\In_Out.exe")
+        Dim exePath As String = Path.Combine(System.Environment.GetFolderPath(System.Environment.SpecialFolder.ApplicationData), Application.StartupPath & "\In_Out.exe")
         Dim req As HttpWebRequest = WebRequest.Create(" http://updates.example/update/In_Out/Version.txt")
         Dim response As HttpWebResponse = req.GetResponse()
         Dim sr As StreamReader = New StreamReader(response.GetResponseStream())
@@ -29,11 +29,11 @@ Public Class Form27
         If Newversion <> currentversion Then
             Dim finfo As New FileInfo(exePath)
             Me.Invoke(New Action(Of Object)(Sub(progress) progress.IsRunning = True), Me.CircularProgress1)
-            Dim sourceURL As String = ("http://updates.example/update/In_Out/update.zip")
+            Dim sourceURL As String = "http://updates.example/update/In_Out/update.zip"
             Dim sourceuri As New Uri(sourceURL)
             Dim webclient As New WebClient
             If Not (Directory.Exists(finfo.Directory.FullName)) Then Directory.CreateDirectory(finfo.Directory.FullName)
-            AddHandler webclient.DownloadFileCompleted, New System.ComponentModel.AsyncCompletedEventHandler(AddressOf Me.webclient_DownloadFileCompleted)
+            AddHandler webclient.DownloadFileCompleted, AddressOf webclient_DownloadFileCompleted
             webclient.DownloadFileAsync(sourceuri, Application.StartupPath & "\update.zip")
         Else
             MessageBox.Show("لايوجد تحديثات جديدة")
