@@ -37,7 +37,7 @@ Public Class Form27
             webclient.DownloadFileAsync(sourceuri, Application.StartupPath & "\update.zip")
         Else
             MessageBox.Show("لايوجد تحديثات جديدة")
-            Shell(Application.StartupPath & "\In_Out.exe", 2)
+            Shell(Application.StartupPath & "\In_Out.exe", AppWinStyle.MinimizedFocus)
             End
         End If
         Exit Sub
@@ -45,7 +45,7 @@ L1:
 10:
         Me.Invoke(New Action(Of Object)(Sub(progress) progress.IsRunning = Not progress.IsRunning), Me.CircularProgress1)
         MessageBox.Show(" فشل عملية الاتصال بالانترنت")
-        Shell(Application.StartupPath & "\In_Out.exe", 1)
+        Shell(Application.StartupPath & "\In_Out.exe", AppWinStyle.NormalFocus)
         End
     End Sub
 
@@ -71,14 +71,14 @@ L1:
     Private Sub webclient_DownloadFileCompleted(ByVal sender As Object, ByVal e As System.ComponentModel.AsyncCompletedEventArgs)
         If e.Error IsNot Nothing Then
             MessageBox.Show(" فشل عملية الاتصال بالانترنت")
-            Shell(Application.StartupPath & "\In_Out.exe", 1)
+            Shell(Application.StartupPath & "\In_Out.exe", AppWinStyle.NormalFocus)
             End
         End If
         Dim startupFolder = shObj.NameSpace(Application.StartupPath)
         Dim updateZip = shObj.NameSpace(Application.StartupPath & "\update.zip")
         startupFolder.CopyHere(updateZip.Items, 16)
         MessageBox.Show("تم استكمال التحميل بنجاح.")
-        Shell(Application.StartupPath & "\In_Out.exe", 1)
+        Shell(Application.StartupPath & "\In_Out.exe", AppWinStyle.NormalFocus)
         End
     End Sub
 End Class
