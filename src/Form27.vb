@@ -42,7 +42,6 @@ Public Class Form27
         End If
         Exit Sub
 L1:
-10:
         Me.Invoke(New Action(Of Object)(Sub(progress) progress.IsRunning = Not progress.IsRunning), Me.CircularProgress1)
         MessageBox.Show(" فشل عملية الاتصال بالانترنت")
         Shell(Application.StartupPath & "\In_Out.exe", AppWinStyle.NormalFocus)
